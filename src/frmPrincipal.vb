@@ -343,7 +343,7 @@ Public Class frmPrincipal
             txt.Name = "txt" & e
             txt.Text = ""
             txt.Font = txtTipo_Aux.Font
-            txt.Tag = CDbl(c)
+            txt.Tag = If(IsNumeric(c), CDbl(c), Val(c) / If(c.Contains("céntimos"), 100, 1))
             Panel1.Controls.Add(txt)
             txt.Location = txtTipo_Aux.Location
 
@@ -775,7 +775,7 @@ Public Class frmPrincipal
 
             If prCaja.ShowDialog = DialogResult.OK Then
 
-                Dim cajaInicial As Double = prCaja.Caja_Inicial
+                Dim cajaInicial As Double = prCaja.CajaInicial
                 Dim idPaseNet As Long = -1
                 idPaseNet = GrabarDatosSQLPASARNET(CodEmp, cajaInicial)
                 LanzaInformePasarNet(idPaseNet)
