@@ -98,8 +98,9 @@ Public Class frmSelEmpleado
             objPanel_Empleado = New PanelTactil.ObjetoPanel
             If Not IsDBNull(cd.Item("ruta_imagen")) Then
                 If cd.Item("ruta_imagen").ToString.Length > 0 Then
-                    If File.Exists(Application.StartupPath & "\Imagenes\" & cd.Item("ruta_imagen")) Then
-                        objPanel_Empleado.ImagenPictureBox = Image.FromFile(Application.StartupPath & "\Imagenes\" & cd.Item("ruta_imagen"))
+                    Dim foto As String = Path.Combine(Application.StartupPath, "Imagenes", cd.Item("ruta_imagen"))
+                    If File.Exists(foto) Then
+                        objPanel_Empleado.ImagenPictureBox = Image.FromFile(foto)
                     End If
                 End If
             End If
