@@ -845,20 +845,19 @@ Public Class frmPrincipal
     End Function
 
     Public Sub GuardarCajaInicial(codigoEmp As Long, importe As Double)
-        Dim Rs As DataTableReader = conxOleDB.ConsultaBD_DataTableReader("SELECT Caja_Inicial FROM AbrirCerrarCaja WHERE fecha = #" & Date.Now.Date _
+        Dim Rs As DataTableReader = conxOleDB.ConsultaBD_DataTableReader("SELECT Caja_Inicial FROM AbrirCerrarCaja WHERE fecha = #" & Format(Date.Now, cdFECHA) _
             & "# AND CodigoTPV = " & comillas & i_cod_TPVNet & comillas)
 
         Dim comand As String
 
-        ' Updates today's row for this terminal if one exists, otherwise inserts it. Both paths
-        ' match on Date.Now.Date in its default string form, not cdFECHA.
+        ' Updates today's row for this terminal if one exists, otherwise inserts it.
         If Rs.Read Then
             comand = "Hora = " & comillas & Date.Now.ToShortTimeString & comillas & ","
             comand += "Codigo_Empleado = " & comillas & codigoEmp & comillas & ","
             comand += "Caja_Inicial = " & comillas & importe & comillas & ","
 
             conxOleDB.Update_BD_Local(NTablaAbrirCerrarCaja, comand, id_movimiento, IsAdditionTotalBD, _
-                                      "fecha = #" & Date.Now.Date & "# AND CodigoTPV = " & comillas & i_cod_TPVNet & comillas, False, "", "", "", -1)
+                                      "fecha = #" & Format(Date.Now, cdFECHA) & "# AND CodigoTPV = " & comillas & i_cod_TPVNet & comillas, False, "", "", "", -1)
         Else
             comand = "Fecha = " & comillas & Date.Now.Date & comillas & ","
             comand += "Hora = " & comillas & Date.Now.ToShortTimeString & comillas & ","
@@ -983,14 +982,12 @@ Public Class frmPrincipal
         conxOleDB.Update_BD_Local("Linea_Forma_Pago", sql, "", False, condicionExtra, False, "", "", "", -1)
 
         sql = "Op_PasoCaja = 1,idpasoCaja_2 = " & comillas & Lastcodigo & comillas & ","
-        ' This second pass uses <=, so rows dated exactly on the cutoff are also marked. The first
-        ' pass over the same table used <.
-        condicionExtra = "CodigoTPV = " & comillas & i_cod_TPVNet & comillas & " And Fecha_Obs <= " _
+        condicionExtra = "CodigoTPV = " & comillas & i_cod_TPVNet & comillas & " And Fecha_Obs < " _
             & comillas & Format(Date.Now.AddDays(-7), cdFECHA) & comillas
         conxOleDB.Update_BD_Local("Parte_de_Caja_Obs", sql, "", False, condicionExtra, False, "", "", "", -1)
 
         sql = "Op_PasoCaja = 1,idpasoCaja_2 = " & comillas & Lastcodigo & comillas & ","
-        condicionExtra = "CodigoTPV = " & comillas & i_cod_TPVNet & comillas & " And cm_fecha <= " _
+        condicionExtra = "CodigoTPV = " & comillas & i_cod_TPVNet & comillas & " And cm_fecha < " _
             & comillas & Format(Date.Now.AddDays(-7), cdFECHA) & comillas
         conxOleDB.Update_BD_Local("CANTIDADES_MONEDA", sql, "", False, condicionExtra, False, "", "", "", -1)
 
