@@ -225,18 +225,17 @@ Public Class frmPrincipal
 
         LocucionVozMini1.ColorFondoBoton = miColores.ObtenerColor_MarcoBoton
         ' The voice button is centred vertically on Button2 and placed 21 px to its left.
-        LocucionVozMini1.Top = Button2.Top + (Button2.Height / 2)
+        LocucionVozMini1.Top = Button2.Top + (Button2.Height - LocucionVozMini1.Height) / 2
         LocucionVozMini1.Left = Button2.Left - 21
     End Sub
 
     Sub CargarConteoCierreCiego()
         ctc_CierreCiego = False
-        Dim Rs As DataTableReader = conxOleDB.ConsultaBD_DataTableReader("Select CierreCiego From parametros_cierre_caja")
+        Dim Rs As DataTableReader = conxOleDB.ConsultaBD_DataTableReader("Select CierreCiego From parametros_cierre_caja where identificador_disco_proc = " & comillas & proc & comillas)
         If Rs.Read Then
             If Not IsDBNull(Rs("CierreCiego")) Then
                 If Rs("CierreCiego").ToString.Length > 0 Then
                     ' Only an exact "S" enables it; another value, a null or no row leaves it off.
-                    ' The first row is read without filtering on identificador_disco_proc.
                     If Rs("CierreCiego").ToString = "S" Then ctc_CierreCiego = True
                 End If
             End If
@@ -475,8 +474,8 @@ Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Saves each Panel2 value as a ConseSecc -3 row, then rebuilds the counting boxes and hides
-    ''' Panel2.
+    ''' Saves each Panel2 value as a ConseSecc -3 row, then rebuilds the counting boxes and swaps
+    ''' Panel2 back for Panel1.
     ''' </summary>
     Private Sub Btn4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         ' Old -3 rows are deleted before inserting, and deleted again if any box is empty, so a
@@ -503,11 +502,13 @@ Public Class frmPrincipal
 
         LimpiarControlesVariables()
         Panel2.Visible = False
+        Panel1.Visible = True
     End Sub
 
     Private Sub Btn3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         txtNumMonedas.Text = ""
         Panel2.Visible = False
+        Panel1.Visible = True
     End Sub
 
     Private Sub Btn1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -523,10 +524,9 @@ Public Class frmPrincipal
             & "# AND CodigoTPV = " & comillas & i_cod_TPVNet & comillas
         Dim Rs As DataTableReader = conxOleDB.ConsultaBD_DataTableReader(comand)
         If Rs.Read Then
-            ' With no row for today, the box shows "0.00" regardless of numDecimales.
             ct_inicial.Text = FormatNumber(Rs("Caja_Inicial"), numDecimales)
         Else
-            ct_inicial.Text = "0.00"
+            ct_inicial.Text = FormatNumber(0, numDecimales)
         End If
         Rs.Close()
     End Sub
@@ -553,8 +553,7 @@ Public Class frmPrincipal
         ' Passed to the closing report.
         Me.CajaInicialGuardada = cajaInicial
 
-        ' CStr shows the raw value, while the other totals are formatted to numDecimales.
-        ct_inicial.Text = CStr(cajaInicial)
+        ct_inicial.Text = FormatNumber(cajaInicial, numDecimales)
     End Sub
 
     ''' <summary>
