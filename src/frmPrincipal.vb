@@ -246,9 +246,11 @@ Public Class frmPrincipal
     Private Sub cmd_Ayuda_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmd_Ayuda.Click
         ' For example, a title of "Cierre Caja" looks for cierrecaja.html in the startup folder.
         ' Nothing happens when the file is missing.
-        If System.IO.File.Exists(Application.StartupPath & "\" & LCase(Replace(lblTitulo.Text, " ", "")) + ".html") Then
+        Dim pagina As String = Path.Combine(Application.StartupPath, LCase(Replace(lblTitulo.Text, " ", "")) + ".html")
+        If System.IO.File.Exists(pagina) Then
             Dim aux As Process
-            aux = Process.Start(Application.StartupPath & "\" & LCase(Replace(lblTitulo.Text, " ", "")) + ".html")
+            ' Unix shows a document through xdg-open.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then aux = Process.Start("xdg-open", pagina) Else aux = Process.Start(pagina)
         End If
     End Sub
 
