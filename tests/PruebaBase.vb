@@ -6,9 +6,9 @@ Imports System.Data.OleDb
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Each test starts on a fresh copy of the data files in the program folder and can answer the
-''' modal windows it opens: message boxes are recorded in Mensajes and closed, and each other
-''' dialog gets the next action given to Responder.
+''' Each test starts on a fresh copy of the data files in the program folder (Application.StartupPath,
+''' the test host's folder) and can answer the modal windows it opens: message boxes are recorded in
+''' Mensajes and closed, and each other dialog gets the next action given to Responder.
 ''' </summary>
 Public MustInherit Class PruebaBase
     Implements IDisposable
