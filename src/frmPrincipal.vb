@@ -921,9 +921,9 @@ Public Class frmPrincipal
     Private Sub frmPrincipal_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         ' Controls.Find searches nested panels, so "txt2" finds the third counting box built by
         ' LimpiarControlesVariables ("txt" & 2). Panel2 boxes are named "txt20" and up and do not
-        ' exist yet. At least three concepts must exist or the index throws.
-        Dim in_Text As TextBox = CType(Controls.Find("txt2", True)(0), TextBox)
-        in_Text.Focus()
+        ' exist yet.
+        Dim in_Text As TextBox = CType(Controls.Find("txt2", True).FirstOrDefault(), TextBox)
+        If in_Text IsNot Nothing Then in_Text.Focus()
     End Sub
 
     Private Sub TxtKeyPress(sender As Object, e As KeyPressEventArgs) Handles txtNumMonedas.KeyPress

@@ -118,14 +118,18 @@ Public Class PantallaTests
     <Fact>
     Sub OtrosTipos_GuardaLosValoresYVuelveAlConteoConEllos()
         Using f As Form = Pantalla("DISCO1", "PROC1")
-            OtrosTipos(f, "0.5", "20", "50")
+            OtrosTipos(f, "0.5", "20")
             Pulsar(Buscar(Of Button)(f, "Button4"))
-            Assert.Equal(3L, Sql("select count(*) from valoresAux where ConseSecc = -3"))
+            Assert.Equal(2L, Sql("select count(*) from valoresAux where ConseSecc = -3"))
             Assert.True(Buscar(Of Panel)(f, "Panel1").Visible)
             Assert.False(Buscar(Of Panel)(f, "Panel2").Visible)
-            Assert.Equal({"0.5", "20", "50"}, Cajas(f))
+            Assert.Equal({"0.5", "20"}, Cajas(f))
             Teclear(Buscar(Of TextBox)(f, "txt1"), "2")
             Assert.Equal("40.00", Buscar(Of TextBox)(f, "txt_total").Text)
+            ' A new start over the two saved types, fewer than the box it focuses.
+            Using otra As Form = Pantalla("DISCO1", "PROC1")
+                Assert.Equal({"0.5", "20"}, Cajas(otra))
+            End Using
 
             Pulsar(Buscar(Of Button)(f, "Button1"))
             Assert.Equal(0L, Sql("select count(*) from valoresAux where ConseSecc = -3"))
