@@ -97,6 +97,11 @@ Public Class PantallaTests
             Assert.Equal("12.56", caja.Text)
             Teclear(caja, ChrW(Keys.Back))
             Assert.Equal("12.5", caja.Text)
+            Dim conteo As TextBox = Buscar(Of TextBox)(f, "txt0")
+            Teclear(conteo, ".")
+            Assert.Equal("", conteo.Text)
+            Teclear(conteo, "2.5")
+            Assert.Equal("2.5", conteo.Text)
         End Using
         Sql("UPDATE Decimal_PVP SET Decimales = 0")
         Using f As Form = Pantalla("DISCO1", "PROC1")
