@@ -612,18 +612,6 @@ Public Class frmPrincipal
             End If
         End If
 
-        '-Sumamos los Parte_de_Caja_Obs con tipo de pago 1 y de tipo entrada_efectivo
-        consulta = "select sum(ImporteCaja_Obs) as Total from Parte_de_Caja_Obs Where Tipo_Pago=1 And Operacion = 1 And CodigoTPV = " _
-                 & comillas & i_cod_TPVNet & comillas & " And Fecha_Obs  < " _
-                 & comillas & Format(Date.Now.AddDays(-7), cdFECHA) & comillas
-
-        Rs = conxOleDB.ConsultaBD_DataTableReader(consulta)
-        If Rs.Read() Then
-            If Not IsDBNull(Rs("Total")) Then
-                If Rs("Total") > 0 Then total = total + FormatNumber(Rs("Total"), numDecimales)
-            End If
-        End If
-
         consulta = "select sum(lf_Total) as Total from Linea_Forma_Pago Where lf_IdTipoPagos = 1 And CodigoTPV = " _
                 & comillas & i_cod_TPVNet & comillas & " And lf_idestTPV = 17 And lf_fecha < " _
                 & comillas & Format(Date.Now.AddDays(-7), cdFECHA) & comillas
@@ -680,17 +668,6 @@ Public Class frmPrincipal
        & " And Tipo_Pago= 3 And Operacion = 1 And Fecha_Obs  < " _
        & comillas & Format(Date.Now.AddDays(-7), cdFECHA) & comillas
 
-        Rs = conxOleDB.ConsultaBD_DataTableReader(consulta)
-        If Rs.Read() Then
-            If Not IsDBNull(Rs("Total")) Then
-                If Rs("Total") > 0 Then total = total + FormatNumber(Rs("Total"), numDecimales)
-            End If
-        End If
-
-        '-Sumamos los Parte_de_Caja_Obs con tipo de pago 3 y de tipo entrada_efectivo
-        consulta = "Select sum(ImporteCaja_Obs) as Total from Parte_de_Caja_Obs Where Tipo_Pago= 3 And Operacion = 1 And CodigoTPV = " _
-                 & comillas & i_cod_TPVNet & comillas & " And Fecha_Obs  < " _
-                 & comillas & Format(Date.Now.AddDays(-7), cdFECHA) & comillas
         Rs = conxOleDB.ConsultaBD_DataTableReader(consulta)
         If Rs.Read() Then
             If Not IsDBNull(Rs("Total")) Then

@@ -46,13 +46,14 @@ Public Class PantallaTests
         Sql("INSERT INTO AbrirCerrarCaja (Fecha, Caja_Inicial, CodigoTPV) VALUES (date('now','localtime'), 150, '1')")
         Sql("INSERT INTO Linea_Forma_Pago (lf_IdTipoPagos, CodigoTPV, lf_fecha, lf_Total) VALUES (3, '1', '" & viejo & "', 40), " &
             "(1, '1', '" & viejo & "', 10), (2, '1', '" & viejo & "', 25), (3, '1', date('now','localtime'), 99), (3, '2', '" & viejo & "', 99)")
+        Sql("INSERT INTO Parte_de_Caja_Obs (Tipo_Pago, Operacion, CodigoTPV, Fecha_Obs, ImporteCaja_Obs) VALUES (1, 1, '1', '" & viejo & "', 5), (3, 1, '1', '" & viejo & "', 5)")
         Using f As Form = Pantalla("DISCO1", "PROC1")
             Assert.Equal(15, Cajas(f).Count)
             Assert.Equal("1 céntimos", Cajas(f)(0))
             Assert.Equal("500 Euros", Cajas(f)(14))
             Assert.Equal("150.00", Buscar(Of TextBox)(f, "ct_inicial").Text)
-            Assert.Equal("40.00", Buscar(Of TextBox)(f, "ct_tarjeta").Text)
-            Assert.Equal("10.00", Buscar(Of TextBox)(f, "ct_Otros").Text)
+            Assert.Equal("45.00", Buscar(Of TextBox)(f, "ct_tarjeta").Text)
+            Assert.Equal("15.00", Buscar(Of TextBox)(f, "ct_Otros").Text)
             Assert.Equal("25.00", Buscar(Of TextBox)(f, "txtFactTotal").Text)
         End Using
         Sql("UPDATE Decimal_PVP SET Decimales = 0")
