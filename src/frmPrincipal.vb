@@ -40,7 +40,7 @@ Public Class frmPrincipal
     Private _versionSqlServer As Boolean = False
 
     ''' <summary>
-    ''' Set by Instance and reset only in cmd_Salir_Click.
+    ''' Set by Instance and reset in cmd_Salir_Click; Instance also replaces a form closed otherwise.
     ''' </summary>
     Private Shared instancia As frmPrincipal
 
@@ -107,7 +107,7 @@ Public Class frmPrincipal
     Public Shared ReadOnly Property Instance(ByVal conexion As OleDbConnection, ByVal disco As String, ByVal proc As String,
                                              ByVal tamaño As Redimensionar, ByVal idiomaTrad As String) As frmPrincipal
         Get
-            If instancia Is Nothing Then
+            If instancia Is Nothing OrElse instancia.IsDisposed Then
                 instancia = New frmPrincipal(conexion, disco, proc, tamaño, idiomaTrad)
             Else
                 instancia.Activate()

@@ -37,6 +37,10 @@ Public Class PantallaTests
         Assert.Same(primera, frmPrincipal.Instance(c, "DISCO1", "PROC1", tamaño, "ES"))
         Pulsar(Buscar(Of Button)(primera, "cmd_Salir"))
         Assert.NotSame(primera, frmPrincipal.Instance(c, "DISCO1", "PROC1", tamaño, "ES"))
+        Dim segunda As frmPrincipal = frmPrincipal.Instance(c, "DISCO1", "PROC1", tamaño, "ES")
+        segunda.Show()
+        segunda.Close()
+        Assert.NotSame(segunda, frmPrincipal.Instance(c, "DISCO1", "PROC1", tamaño, "ES"))
         Pulsar(Buscar(Of Button)(frmPrincipal.Instance(c, "", "", tamaño, "ES"), "cmd_Salir"))
     End Sub
 
