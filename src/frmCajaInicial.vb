@@ -108,11 +108,10 @@ Public Class frmCajaInicial
     Private Sub cmd_Aceptar_Click(sender As Object, e As EventArgs) Handles cmd_Aceptar.Click
 
 
-        If txtCajaInicial.Text.Length > 0 Then
+        If IsNumeric(txtCajaInicial.Text) Then
 
             ' Text converts implicitly to Double using the current culture, so the decimal
-            ' separator must match it. Only emptiness is checked here; the KeyPress filter handles
-            ' the rest.
+            ' separator must match it. Empty or pasted non-numeric text gets the message below.
             CajaInicial = txtCajaInicial.Text
             Me.DialogResult = DialogResult.OK
             Me.Close()

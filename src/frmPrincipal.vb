@@ -376,7 +376,7 @@ Public Class frmPrincipal
     ''' <summary>
     ''' Recomputes the whole count on every change. Each txtN adds its quantity times its Tag, and
     ''' the walk stops at the first missing index. For example, 3 in a box whose Tag is 20 adds 60.
-    ''' Empty boxes add 0.
+    ''' Empty boxes, and boxes with pasted non-numeric text, add 0.
     ''' </summary>
     Private Sub Txttextchanged(sender As Object, e As EventArgs)
         Dim total As Double = 0
@@ -386,7 +386,7 @@ Public Class frmPrincipal
             Dim txt As TextBox = Me.Controls.Find("txt" & i, True)(0)
             Dim totalFila As Double = 0
 
-            If txt.Text.Length > 0 Then
+            If IsNumeric(txt.Text) Then
                 Dim cantidad As Integer = CInt(txt.Text)
                 totalFila = cantidad * txt.Tag
             End If
@@ -450,8 +450,8 @@ Public Class frmPrincipal
 
 
     ''' <summary>
-    ''' Any change to txtNumMonedas drops every txt2N/lbl2N pair and rebuilds that many. Empty text
-    ''' leaves none.
+    ''' Any change to txtNumMonedas drops every txt2N/lbl2N pair and rebuilds that many. Empty or
+    ''' non-numeric (pasted) text leaves none.
     ''' </summary>
     Private Sub CargarTipo_Otros(sender As Object, e As EventArgs) Handles txtNumMonedas.TextChanged
         Dim i As Integer = 0
@@ -461,7 +461,7 @@ Public Class frmPrincipal
             i = i + 1
         End While
 
-        If txtNumMonedas.Text.Length > 0 Then GenerarCamposOtrosTipos(CInt(txtNumMonedas.Text))
+        If IsNumeric(txtNumMonedas.Text) Then GenerarCamposOtrosTipos(CInt(txtNumMonedas.Text))
     End Sub
 
     Private Sub MuestraPanel2(sender As Object, e As EventArgs) Handles Button2.Click

@@ -103,6 +103,9 @@ Public Class CierreTests
     Sub CajaInicial_VaciaAvisaConLaEtiquetaYEnterAcepta()
         Responder(Sub(d)
                       Pulsar(Buscar(Of Button)(d, "cmd_Aceptar"))
+                      Buscar(Of TextBox)(d, "txtCajaInicial").Paste("abc")
+                      Pulsar(Buscar(Of Button)(d, "cmd_Aceptar"))
+                      Buscar(Of TextBox)(d, "txtCajaInicial").Text = ""
                       Teclear(Buscar(Of TextBox)(d, "txtCajaInicial"), "150.5" & vbCr)
                   End Sub)
         Dim c As Data.OleDb.OleDbConnection = Conexion()
@@ -110,7 +113,7 @@ Public Class CierreTests
             Assert.Equal(DialogResult.OK, d.ShowDialog())
             Assert.Equal(150.5, d.CajaInicial)
         End Using
-        Assert.Equal({"CANTIDAD EN METALICO CON LA QUE EMPIEZA EL DIA"}, Mensajes)
+        Assert.Equal(Enumerable.Repeat("CANTIDAD EN METALICO CON LA QUE EMPIEZA EL DIA", 2), Mensajes)
     End Sub
 
     Private Sub Cerrar(f As Form, importe As String)

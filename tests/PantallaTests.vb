@@ -85,6 +85,8 @@ Public Class PantallaTests
             Assert.Equal("61.00", Buscar(Of TextBox)(f, "txt_total").Text)
             Assert.Equal("61.00", Buscar(Of TextBox)(f, "ct_recuento").Text)
             Assert.Equal("111.00", Buscar(Of TextBox)(f, "txtInicialEfectivo").Text)
+            Buscar(Of TextBox)(f, "txt0").Paste("abc")
+            Assert.Equal("61.00", Buscar(Of TextBox)(f, "txt_total").Text)
         End Using
     End Sub
 
@@ -102,6 +104,8 @@ Public Class PantallaTests
             Assert.Equal("12.56", caja.Text)
             Teclear(caja, ChrW(Keys.Back))
             Assert.Equal("12.5", caja.Text)
+            tipos.Paste("x")
+            Assert.Empty(f.Controls.Find("txt20", True))
             Dim conteo As TextBox = Buscar(Of TextBox)(f, "txt0")
             Teclear(conteo, ".")
             Assert.Equal("", conteo.Text)
