@@ -91,6 +91,7 @@ Public Class frmPrincipal
         If Rs.Read Then
             Me.idioma = IIf(IsDBNull(Rs("Acronimo_idioma")), "ES", Rs("Acronimo_idioma"))
         End If
+        Rs.Close()
         lanzarPrincipal()
 
         If LCase(conxOleDB._conexion.ConnectionString).Contains("puerto_a_puerto") Or LCase(conxOleDB._conexion.ConnectionString).Contains("puerto_pv") Then
@@ -142,12 +143,17 @@ Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Kept open for the form's life; LanzaInformePasarNet passes it to the report.
+    ''' Kept open for the form's life and closed when it is disposed; LanzaInformePasarNet passes it
+    ''' to the report.
     ''' </summary>
     Public Sub AbroConexionInformes()
         Dim strConnection As String = "provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Application.StartupPath & "\informartes.mdb"
         miConexionPrecios = New OleDbConnection(strConnection)
         miConexionPrecios.Open()
+    End Sub
+
+    Private Sub frmPrincipal_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        miConexionPrecios.Close()
     End Sub
 
     Private Sub AbrirConexionLocal()
@@ -279,11 +285,11 @@ Public Class frmPrincipal
     Private Sub LimpiarControlesVariables()
         Dim e As Integer = 0
 
-        ' Removes the txtN/lblN pairs from a previous build, walking from 0 to the first missing
+        ' Disposes the txtN/lblN pairs from a previous build, walking from 0 to the first missing
         ' index, so the numbering must stay contiguous.
         While Me.Controls.Find("txt" & e, True).Count > 0
-            Panel1.Controls.Remove(Controls.Find("txt" & e, True)(0))
-            Panel1.Controls.Remove(Controls.Find("lbl" & e, True)(0))
+            Controls.Find("txt" & e, True)(0).Dispose()
+            Controls.Find("lbl" & e, True)(0).Dispose()
             e = e + 1
         End While
 
@@ -456,8 +462,8 @@ Public Class frmPrincipal
     Private Sub CargarTipo_Otros(sender As Object, e As EventArgs) Handles txtNumMonedas.TextChanged
         Dim i As Integer = 0
         While Me.Controls.Find("txt2" & i, True).Count > 0
-            Panel2.Controls.Remove(Controls.Find("txt2" & i, True)(0))
-            Panel2.Controls.Remove(Controls.Find("lbl2" & i, True)(0))
+            Controls.Find("txt2" & i, True)(0).Dispose()
+            Controls.Find("lbl2" & i, True)(0).Dispose()
             i = i + 1
         End While
 

@@ -78,6 +78,7 @@ Public Class frmSelEmpleado
         If cd.Read Then
             Me.lblTitulo.Text = cd.Item("nombre")
         End If
+        cd.Close()
     End Sub
 
     Private Function rellenarTextoTitulo(codigo As Integer) As String
@@ -86,6 +87,7 @@ Public Class frmSelEmpleado
         If cd.Read Then
             Me.lblTitulo.Text = cd.Item("nombre")
         End If
+        cd.Close()
 
         Return mensaje
     End Function
@@ -116,13 +118,14 @@ Public Class frmSelEmpleado
             objPanel_Empleado.FuenteTextoBoton = New Font("ARIAL", 12, FontStyle.Bold)
             objPanel_Empleado.TextoLabel = cd.Item("nombre") & " " & cd.Item("apellidos")
             objPanel_Empleado.Anchor = AnchorStyles.Bottom Or AnchorStyles.Top Or AnchorStyles.Right Or AnchorStyles.Left
-            Dim miEmpleado As New Empleado(cd.Item("codigo").ToString, cd.Item("nombre").ToString, cd.Item("apellidos").ToString, cd.Item("ruta_imagen").ToString, cd.Item("codigo_empleado").ToString, cd.Item("color_fondo_rgb").ToString, cd.Item("password").ToString)
+            Dim miEmpleado As New Empleado(cd.Item("codigo").ToString, cd.Item("nombre").ToString, cd.Item("apellidos").ToString, cd.Item("codigo_empleado").ToString, cd.Item("ruta_imagen").ToString, cd.Item("color_fondo_rgb").ToString, cd.Item("password").ToString)
             objPanel_Empleado.Valor = miEmpleado
 
             AddHandler objPanel_Empleado.ClickBoton, AddressOf objPanel_Empleado_ClickBoton
             listaP.Add(objPanel_Empleado)
             indice += 1
         End While
+        cd.Close()
         PanelEmpleados.MostrarLista(listaP)
     End Sub
 
