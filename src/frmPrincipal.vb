@@ -15,19 +15,19 @@ Public Class frmPrincipal
     Private ctc_CierreCiego As Boolean
 
     Private miConexion As OleDbConnection
-    Private miConexionPrecios As OleDbConnection
+    Private miConexionInformes As OleDbConnection
     Private tamaño As Redimensionar
     Private miColores As Colorear
 
     Private variable As VariablesIniciales = New VariablesIniciales
     Dim DiscoDeInstalacion As String
-    Private dSC As String
+    Private procesador As String
 
     Dim ancho As Double
     Dim alto As Double
 
     Private idioma As String
-    Private proc As String
+    Private identificador As String
     Private NameBD As String
     Private misIdiomas As Idiomas
     Private ColorFoco As Color
@@ -51,12 +51,12 @@ Public Class frmPrincipal
         ' conxOleDB must exist before obtenerNombreBD, which reads its connection string.
         Me.conxOleDB = New ConexionBD(Me.miConexion)
         Me.DiscoDeInstalacion = disco
-        Me.dSC = proc
-        Me.miColores = New Colorear(Me.miConexion, Me.DiscoDeInstalacion, Me.dSC,
+        Me.procesador = proc
+        Me.miColores = New Colorear(Me.miConexion, Me.DiscoDeInstalacion, Me.procesador,
                                   GetExecutingAssembly.GetName.Name & "." & Me.GetType.ToString)
         Me.tamaño = tamaño
         Me.idioma = idiomaTrad
-        Me.proc = Me.DiscoDeInstalacion & Me.dSC
+        Me.identificador = Me.DiscoDeInstalacion & Me.procesador
         AbroConexionInformes()
         Me.NameBD = obtenerNombreBD()
         lanzarPrincipal()
@@ -74,13 +74,13 @@ Public Class frmPrincipal
     ''' connection and takes the language from the idioma table, falling back to "ES".
     ''' </summary>
     Public Sub New()
-        ObtenerDisco_Procesador(Me.DiscoDeInstalacion, Me.dSC)
+        ObtenerDisco_Procesador(Me.DiscoDeInstalacion, Me.procesador)
         Me.conxOleDB = ConexionBD.AbrirConexion()
         Me.miConexion = conxOleDB._conexion
-        Me.tamaño = New Redimensionar(Me.miConexion, Me.DiscoDeInstalacion, Me.dSC)
-        Me.miColores = New Colorear(Me.miConexion, Me.DiscoDeInstalacion, Me.dSC,
+        Me.tamaño = New Redimensionar(Me.miConexion, Me.DiscoDeInstalacion, Me.procesador)
+        Me.miColores = New Colorear(Me.miConexion, Me.DiscoDeInstalacion, Me.procesador,
                                   GetExecutingAssembly.GetName.Name & "." & Me.GetType.ToString)
-        Me.proc = Me.DiscoDeInstalacion & Me.dSC
+        Me.identificador = Me.DiscoDeInstalacion & Me.procesador
         'Abro conexión a Informartes.mdb'
         AbroConexionInformes()
         Me.NameBD = obtenerNombreBD()
@@ -148,12 +148,12 @@ Public Class frmPrincipal
     ''' </summary>
     Public Sub AbroConexionInformes()
         Dim strConnection As String = "provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Application.StartupPath & "\informartes.mdb"
-        miConexionPrecios = New OleDbConnection(strConnection)
-        miConexionPrecios.Open()
+        miConexionInformes = New OleDbConnection(strConnection)
+        miConexionInformes.Open()
     End Sub
 
     Private Sub frmPrincipal_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
-        miConexionPrecios.Close()
+        miConexionInformes.Close()
     End Sub
 
     Private Sub AbrirConexionLocal()
@@ -206,7 +206,7 @@ Public Class frmPrincipal
             numDecimales = IIf(IsDBNull(RsDec("Decimales")), 0, RsDec("Decimales"))
         End If
 
-        RsDec = conxOleDB.ConsultaBD_DataTableReader("Select CodigoTPV From parametros_cierre_caja where identificador_disco_proc = " & comillas & proc & comillas)
+        RsDec = conxOleDB.ConsultaBD_DataTableReader("Select CodigoTPV From parametros_cierre_caja where identificador_disco_proc = " & comillas & identificador & comillas)
         If RsDec.Read Then
             ' If no row matches this disk and processor, i_cod_TPVNet stays "".
             i_cod_TPVNet = RsDec("CodigoTPV")
@@ -237,7 +237,7 @@ Public Class frmPrincipal
 
     Sub CargarConteoCierreCiego()
         ctc_CierreCiego = False
-        Dim Rs As DataTableReader = conxOleDB.ConsultaBD_DataTableReader("Select CierreCiego From parametros_cierre_caja where identificador_disco_proc = " & comillas & proc & comillas)
+        Dim Rs As DataTableReader = conxOleDB.ConsultaBD_DataTableReader("Select CierreCiego From parametros_cierre_caja where identificador_disco_proc = " & comillas & identificador & comillas)
         If Rs.Read Then
             If Not IsDBNull(Rs("CierreCiego")) Then
                 If Rs("CierreCiego").ToString.Length > 0 Then
@@ -266,7 +266,7 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub LoadConfRegional(sender As Object, e As EventArgs) Handles Bandera.Click
-        Dim p_ConfRegional As New ConfRegional.frm_Principal(miConexion, DiscoDeInstalacion, dSC, tamaño, idioma)
+        Dim p_ConfRegional As New ConfRegional.frm_Principal(miConexion, DiscoDeInstalacion, procesador, tamaño, idioma)
         p_ConfRegional.Show()
     End Sub
 
@@ -752,10 +752,10 @@ Public Class frmPrincipal
     ''' before the report because the report receives its id.
     ''' </summary>
     Private Sub cmdCerrarCaja_Click(sender As Object, e As EventArgs) Handles cmdCerrarCaja.Click
-        Dim frm As frmSelEmpleado = New frmSelEmpleado(miConexion, DiscoDeInstalacion, dSC, tamaño, idioma)
+        Dim frm As frmSelEmpleado = New frmSelEmpleado(miConexion, DiscoDeInstalacion, procesador, tamaño, idioma)
         If frm.ShowDialog = DialogResult.OK Then
             Dim CodEmp As Long = frm.codEmpleadoSel
-            Dim prCaja As frmCajaInicial = New frmCajaInicial(miConexion, DiscoDeInstalacion, dSC, tamaño, idioma, numDecimales)
+            Dim prCaja As frmCajaInicial = New frmCajaInicial(miConexion, DiscoDeInstalacion, procesador, tamaño, idioma, numDecimales)
 
             If prCaja.ShowDialog = DialogResult.OK Then
 
@@ -782,18 +782,18 @@ Public Class frmPrincipal
         Dim PosReal As Point = New Point(Left + fr_botones.Left + 3, Top + fr_cabecera.Top + fr_botones.Top + 23)
         Dim tamañoPanel As Size = fr_botones.Size
 
-        Dim xxx As Listados_Caja_Ventas.Listados_Caja = New Listados_Caja_Ventas.Listados_Caja(miConexion, miConexionPrecios, PosReal, tamañoPanel, miColores, _
+        Dim informe As Listados_Caja_Ventas.Listados_Caja = New Listados_Caja_Ventas.Listados_Caja(miConexion, miConexionInformes, PosReal, tamañoPanel, miColores, _
                                                                                                Me.tamaño, idioma, NameBD, IsAdditionTotalBD)
         'Lanza el informe para un rango de fechas determinadas.
         Dim fecha As Date = Date.Now
-        If EsHorarioCierreDiaSiguiente(conxOleDB, DiscoDeInstalacion & dSC) Then
+        If EsHorarioCierreDiaSiguiente(conxOleDB, DiscoDeInstalacion & procesador) Then
             ' For a shift that crosses midnight, the report range starts a day earlier and still
             ' ends now.
             fecha = Date.Now.AddDays(-1)
         End If
 
         ' CInt requires the terminal code to be numeric.
-        xxx.CrearListadoCajaDiariaGeneralFormatoTicket(fecha, Date.Now, False, Me.id_movimiento, idPasoCaja, CInt(i_cod_TPVNet), _
+        informe.CrearListadoCajaDiariaGeneralFormatoTicket(fecha, Date.Now, False, Me.id_movimiento, idPasoCaja, CInt(i_cod_TPVNet), _
                                                        chkTotalizado.Checked, Me.CajaInicialGuardada, Me.ctc_CierreCiego)
     End Sub
 
@@ -856,7 +856,7 @@ Public Class frmPrincipal
 
 
     'Cálculos de la diferencia'
-    Private Sub ct_conteo_TextChanged(sender As Object, e As EventArgs) Handles txt_total.TextChanged
+    Private Sub txt_total_TextChanged(sender As Object, e As EventArgs) Handles txt_total.TextChanged
         ' Runs whenever the counted total changes. txtInicialEfectivo = card + counted + others,
         ' and blank boxes count as 0. For example, 50.00 + 120.00 + 30.00 = 200.00. Text is
         ' converted to Double using the current culture.
