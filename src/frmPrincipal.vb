@@ -254,9 +254,8 @@ Public Class frmPrincipal
         ' Nothing happens when the file is missing.
         Dim pagina As String = Path.Combine(Application.StartupPath, LCase(Replace(lblTitulo.Text, " ", "")) + ".html")
         If System.IO.File.Exists(pagina) Then
-            Dim aux As Process
             ' Unix shows a document through xdg-open.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then aux = Process.Start("xdg-open", pagina) Else aux = Process.Start(pagina)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", pagina) Else Process.Start(pagina)
         End If
     End Sub
 
@@ -308,7 +307,7 @@ Public Class frmPrincipal
                     Conceptos.Clear()
                 End If
             Else
-                Dim rs As Integer = conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
+                conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
                 Conceptos.Clear()
             End If
         End While
@@ -488,7 +487,7 @@ Public Class frmPrincipal
     Private Sub Btn4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         ' Old -3 rows are deleted before inserting, and deleted again if any box is empty, so a
         ' partial set is never left behind.
-        Dim idMov As Integer = conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
+        conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
 
         'Grabacion Nuevos datos
         Dim cont As Integer = 0
@@ -496,12 +495,12 @@ Public Class frmPrincipal
         While Me.Controls.Find("txt2" & cont, True).Count > 0
             If Me.Controls.Find("txt2" & cont, True)(0).Text.Length > 0 Then
                 ' Single quotes are doubled so the text stays inside the SQL literal.
-                Dim rs2 As Integer = conxOleDB.GrabacionBD("Insert into valoresAux (ConseSecc,Variable_Aux, TipoGrabacion, Valor_Aux) " _
+                conxOleDB.GrabacionBD("Insert into valoresAux (ConseSecc,Variable_Aux, TipoGrabacion, Valor_Aux) " _
                                                      & "VALUES (-3," & comillas & Replace(Me.Controls.Find("txt2" & cont, True)(0).Text, "'", "''") & comillas _
                                                           & "," & "-1, 'N')")
             Else
                 MsgBox("Debe introducir cantidad en cada tipo de dato")
-                Dim rs4 As Integer = conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
+                conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
                 Exit Sub
             End If
 
@@ -521,7 +520,7 @@ Public Class frmPrincipal
 
     Private Sub Btn1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         ' Discards the saved -3 rows and rebuilds the counting boxes.
-        Dim idMov As Integer = conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
+        conxOleDB.GrabacionBD("Delete From valoresAux Where ConseSecc=-3")
         LimpiarControlesVariables()
     End Sub
 
@@ -542,11 +541,7 @@ Public Class frmPrincipal
     Sub cargardatosconteo()
         Dim Rs As DataTableReader
         Dim Comand As String
-        Dim DatoAux As Double
         Dim cajaInicial As Double = 0
-        Dim ventasEfectivo As Double = 0
-        Dim totalOtros As Double = 0
-        Dim total As Double = 0
 
         ' Date() is evaluated by the database, not formatted through cdFECHA.
         Comand = "select Caja_Inicial from AbrirCerrarCaja where CodigoTPV  = " & comillas & i_cod_TPVNet & comillas _
@@ -760,8 +755,7 @@ Public Class frmPrincipal
             If prCaja.ShowDialog = DialogResult.OK Then
 
                 Dim cajaInicial As Double = prCaja.CajaInicial
-                Dim idPaseNet As Long = -1
-                idPaseNet = GrabarDatosSQLPASARNET(CodEmp, cajaInicial)
+                Dim idPaseNet As Long = GrabarDatosSQLPASARNET(CodEmp, cajaInicial)
                 LanzaInformePasarNet(idPaseNet)
 
                 Dim Conexion As ConexionNet = New ConexionNet(conxOleDB._conexion)
@@ -770,7 +764,7 @@ Public Class frmPrincipal
                 If FuncionesComunes.TieneActivadoVeriFactu(Conexion) Then
                     If Not FuncionesComunes.VeriFactuModoOnline(Conexion) AndAlso FuncionesComunes.ExisteAlgunaFacturaEnviadaEsteAnio(Conexion) Then
                         Dim eventosVF As ServicioEventosVF = New ServicioEventosVF(Conexion, NameBD, i_cod_TPVNet)
-                        Dim result As ServicioEventosVF.ResultadoEvento = eventosVF.Evento_Resumen("Ciertre de caja de FECHA " + Now.ToString("dd/MM/yyyy HH:mm:ss"), Now, 1, 0, 0D, 0D, 0)
+                        eventosVF.Evento_Resumen("Ciertre de caja de FECHA " + Now.ToString("dd/MM/yyyy HH:mm:ss"), Now, 1, 0, 0D, 0D, 0)
                     End If
                 End If
             End If
@@ -804,7 +798,6 @@ Public Class frmPrincipal
         ' hour part of ic1 and ic2 is kept.
         Dim dia1 As Integer = 8, dia2 As Integer = 21
         Dim horaActual As Integer
-        Dim ahora As Date = Date.Now
         horaActual = Date.Now.Hour
 
         sql = "Select ic1,ic2 From parametros_cierre_caja where identificador_disco_proc = " & comillas & identificador & comillas
