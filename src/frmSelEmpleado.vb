@@ -6,17 +6,17 @@ Imports System.IO
 Public Class frmSelEmpleado
     Private conn As OleDbConnection
     Private conm As OleDbConnection
-    Dim RedimensionarVax As Utilidades.Redimensionar
+    Dim tamaño As Utilidades.Redimensionar
     Dim Colorear As Utilidades.Colorear
     Private Variables As New Utilidades.VariablesIniciales
-    Private discoV, procV, cadenaFAV As String
+    Private discoV, procV, identificador As String
     Private anchoI, altoI As Double
     Private TipoIluminacion As String
     Private idiomaTrad As String
-    Private radTemp As Utilidades.Idiomas
+    Private misIdiomas As Utilidades.Idiomas
 
     Private colorTexto As System.Drawing.Color
-    Private colorRadio As System.Drawing.Color
+    Private colorFoco As System.Drawing.Color
 
     Private cx As Utilidades.ConexionBD
     Public codEmpleadoSel As Long = -1
@@ -35,9 +35,9 @@ Public Class frmSelEmpleado
         discoV = disco
         procV = _proc
         Colorear = New Utilidades.Colorear(conn, discoV, procV, System.Reflection.Assembly.GetExecutingAssembly.GetName().Name & "frm" & Me.GetType.ToString)
-        RedimensionarVax = tamaño
+        Me.tamaño = tamaño
         Me.idiomaTrad = idiomaTrad
-        cadenaFAV = discoV & procV
+        identificador = discoV & procV
         lanzarPrincipal()
 
     End Sub
@@ -47,20 +47,20 @@ Public Class frmSelEmpleado
 
         Colorear.ColorearFormulario(Me)
 
-        RedimensionarVax.ObtenerDimensiones(Me.anchoI, Me.altoI)
-        RedimensionarVax.CambiarTamaño(Me, Me.Width, Me.Height, anchoI, altoI, True)
+        tamaño.ObtenerDimensiones(Me.anchoI, Me.altoI)
+        tamaño.CambiarTamaño(Me, Me.Width, Me.Height, anchoI, altoI, True)
         Me.anchoI = Me.Width
         Me.altoI = Me.Height
 
         Me.Traducir()
         Me.colorTexto = Me.Colorear.Obtenercolorletra
-        Me.colorRadio = Me.cmd_Salir.FlatAppearance.BorderColor
+        Me.colorFoco = Me.cmd_Salir.FlatAppearance.BorderColor
     End Sub
 
     Private Sub Traducir()
         If Me.idiomaTrad = "Español" Then Exit Sub
-        Me.radTemp = New Utilidades.Idiomas
-        radTemp.TraducirFormulario(Me.conn, Me)
+        Me.misIdiomas = New Utilidades.Idiomas
+        misIdiomas.TraducirFormulario(Me.conn, Me)
     End Sub
 
     Private Sub frmSelEmpleado_Load(sender As Object, e As EventArgs) Handles MyBase.Load
