@@ -160,7 +160,7 @@ Public Class frmSelEmpleado
             Me.Close()
         Else
             If intentosClave < 3 Then
-                Dim c As MsgBoxResult = MsgBox("La clave es incorrecta.", vbOKOnly + vbInformation, "Incorrecto")
+                MsgBox("La clave es incorrecta.", vbOKOnly + vbInformation, "Incorrecto")
                 intentosClave += 1
             Else
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
@@ -170,8 +170,7 @@ Public Class frmSelEmpleado
     End Sub
 
     Private Sub objPanel_Empleado_ClickBoton(sender As Object, e As Object)
-        Dim PanelS As New PanelTactil.ObjetoPanel
-        PanelS = e
+        Dim PanelS As PanelTactil.ObjetoPanel = e
         Dim empleadoSel As Empleado = PanelS.Valor
 
         Me.lblNomEmpleado.Text = empleadoSel.altaNOMBRE_EMPLEADO & " " & empleadoSel.altaAPELLIDOS_EMPLEADO
