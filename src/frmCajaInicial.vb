@@ -6,14 +6,14 @@ Public Class frmCajaInicial
     Dim cnppal As OleDbConnection
     Dim clsRedimen As Redimensionar
 
-    Dim rutabase, rutabaseppal, titulo As String
+    Dim disco, procesador, idioma As String
     Dim anchoini, altoini As Double
-    Dim fichero_ini As String
+    Dim identificador As String
     Dim nomImpresora As String
     Dim cColorear As Colorear
     Dim varInicio As New VariablesIniciales
     Dim Traductor As Idiomas
-    Dim mNuevoColor, mNuevoColorLetra As Color
+    Dim colorFoco, colorTexto As Color
     Dim conex As ConexionBD
     Dim numDecimales As Integer = 2
 
@@ -24,15 +24,15 @@ Public Class frmCajaInicial
     Public Sub New(conexion As OleDbConnection, disco As String, _proc As String, tamaño As Redimensionar, idiomaTrad As String, _numdecimales As Integer)
         Me.cn = conexion
         conex = New ConexionBD(cn)
-        rutabase = disco
-        rutabaseppal = _proc
-        cColorear = New Colorear(cn, rutabase, rutabaseppal, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & ":" & Me.GetType.ToString)
+        Me.disco = disco
+        procesador = _proc
+        cColorear = New Colorear(cn, disco, procesador, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & ":" & Me.GetType.ToString)
 
         clsRedimen = tamaño
-        titulo = idiomaTrad
-        fichero_ini = rutabase & rutabaseppal
+        idioma = idiomaTrad
+        identificador = disco & procesador
         numDecimales = _numdecimales
-        ' Builds the controls, so it must stay last; it needs cColorear, clsRedimen and titulo set
+        ' Builds the controls, so it must stay last; it needs cColorear, clsRedimen and idioma set
         ' above.
         lanzarPrincipal()
 
@@ -51,18 +51,18 @@ Public Class frmCajaInicial
         anchoini = Me.Width
         altoini = Me.Height
 
-        colorearTest()
+        Traducir()
 
-        mNuevoColorLetra = cColorear.Obtenercolorletra
-        mNuevoColor = cmd_Salir.FlatAppearance.BorderColor
+        colorTexto = cColorear.Obtenercolorletra
+        colorFoco = cmd_Salir.FlatAppearance.BorderColor
 
     End Sub
 
 #Region "Idiomas"
-    Private Sub colorearTest()
+    Private Sub Traducir()
 
 
-        If titulo <> "XXXXXXX" Then 'Titulo diferente a XXXXXXX
+        If idioma <> "XXXXXXX" Then 'Idioma diferente a XXXXXXX
             Traductor = New Idiomas
             Traductor.TraducirFormulario(cn, Me)
         End If
@@ -81,14 +81,14 @@ Public Class frmCajaInicial
     End Sub
 
 
-    Private Sub txtRazonSocial_GotFocus(sender As Object, e As EventArgs) Handles txtCajaInicial.GotFocus
+    Private Sub txtCajaInicial_GotFocus(sender As Object, e As EventArgs) Handles txtCajaInicial.GotFocus
 
         txtCajaInicial.BackColor = cColorear.ObtenerColor_Foco
         txtCajaInicial.SelectAll()
     End Sub
 
 
-    Private Sub txtRazonSocial_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCajaInicial.KeyPress
+    Private Sub txtCajaInicial_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCajaInicial.KeyPress
         'Enter u OK Teclado Virtual
         If e.KeyChar = Convert.ToChar(Keys.Enter) Then
             ' cmd_Aceptar_Click never reads e, so passing Nothing is fine.
