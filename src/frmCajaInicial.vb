@@ -117,7 +117,7 @@ Public Class frmCajaInicial
             Me.Close()
         Else
             ' The label text is reused as the prompt, so the message follows its translation.
-            Dim _msgBox As MsgBoxResult = MsgBox(Me.Label1.Text.Replace(":", ""), MsgBoxStyle.Information, Me.Text)
+            MsgBox(Me.Label1.Text.Replace(":", ""), MsgBoxStyle.Information, Me.Text)
             txtCajaInicial.Focus()
         End If
     End Sub
