@@ -780,7 +780,7 @@ Public Class frmPrincipal
                                                                                                Me.tamaño, idioma, NameBD, IsAdditionTotalBD)
         'Lanza el informe para un rango de fechas determinadas.
         Dim fecha As Date = Date.Now
-        If EsHorarioCierreDiaSiguiente(conxOleDB, DiscoDeInstalacion & procesador) Then
+        If EsHorarioCierreDiaSiguiente(conxOleDB, identificador) Then
             ' For a shift that crosses midnight, the report range starts a day earlier and still
             ' ends now.
             fecha = Date.Now.AddDays(-1)
